@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CB_Export As System.Windows.Forms.CheckBox
+    Friend WithEvents RB_WELDET As System.Windows.Forms.RadioButton
+    Friend WithEvents GB_OUTPUTSET As System.Windows.Forms.GroupBox
+    Friend WithEvents LB_OUTPUTSET As System.Windows.Forms.ListBox
+    Friend WithEvents tb_selection As System.Windows.Forms.Button
+    Friend WithEvents CB_SPGR As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_CWELD As System.Windows.Forms.CheckBox
+    Friend WithEvents RB_WELDPOINT As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_NONLIN As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_SPGR_RA As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_ENDURANCE As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_SPGR_MULTI As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_multi As System.Windows.Forms.RadioButton
+    Friend WithEvents GB_EXPORTGROESSEN As System.Windows.Forms.GroupBox
+    Friend WithEvents CB_NORMALENVEKTOR As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_TEMPERATUR As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_SPGR_MULTI As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_HAUPTSPANNUNGEN As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_SPANNUNGSTENSOREN As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_OBERFLRAU As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_KNOTENKOORD As System.Windows.Forms.CheckBox
+    Friend WithEvents CB_OBERFLINDEX As System.Windows.Forms.CheckBox
+    Friend WithEvents RB_HOTSPOT As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_UserDefinition As System.Windows.Forms.RadioButton
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents GB_TRANS As System.Windows.Forms.GroupBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents E_Z As System.Windows.Forms.TextBox
+    Friend WithEvents E_Y As System.Windows.Forms.TextBox
+    Friend WithEvents E_X As System.Windows.Forms.TextBox
+    Friend WithEvents CB_TRANSFORM As System.Windows.Forms.CheckBox
+    Friend WithEvents GB_EXTRAPOLATION As System.Windows.Forms.GroupBox
+    Friend WithEvents E_Outside As System.Windows.Forms.TextBox
+    Friend WithEvents E_midle As System.Windows.Forms.TextBox
+    Friend WithEvents E_inside As System.Windows.Forms.TextBox
+    Friend WithEvents RB_extr As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_linear As System.Windows.Forms.RadioButton
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents CB_QUICKCHECK As System.Windows.Forms.CheckBox
+    Friend WithEvents RB_Element As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_Node As System.Windows.Forms.RadioButton
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents E_GRUPPE As System.Windows.Forms.TextBox
+End Class
