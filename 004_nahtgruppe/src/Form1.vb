@@ -255,7 +255,7 @@ Public Class Form1
 		
 		If Err.Number <> 0 Then
 			Dim rm As New _
-			System.Resources.ResourceManager("Oberflgruppe.strings", GetType(Form1).Assembly)
+			System.Resources.ResourceManager("nahtgruppe.strings", GetType(Form1).Assembly)
 			
 			MsgBox(rm.GetString("txtfemap"), MsgBoxStyle.Exclamation, rm.GetString("txtfehler"))
 			Err.Clear()

@@ -1,4 +1,11 @@
 Public Class Form2
+    <STAThread()> _
+    Shared Sub Main()
+        Dim Form2 As New Form2
+        Form2.Form2Laden()
+        Application.Run(Form2)
+    End Sub
+
     Public Sub Form2Laden()
 
         Dim Makros_in_FEMAP_einbinden As New Makros_in_FEMAP_einbinden
