@@ -41,6 +41,10 @@ Public Class Programm
         Throw New Exception("nicht erschienen: " & was)
     End Function
 
+    Public Sub WarteBis(ByVal bedingung As Func(Of Boolean), ByVal was As String)
+        Warte(Function() If(bedingung(), was, Nothing), was)
+    End Sub
+
     Private Shared Function OffenesFormular(ByVal passt As Func(Of Form, Boolean)) As Form
         For Each f As Form In Application.OpenForms
             If f.Visible AndAlso passt(f) Then Return f
@@ -56,7 +60,8 @@ Public Class Programm
     Public Function Meldung() As String
         Dim box As Form = Warte(Function() OffenesFormular(Function(f) f.GetType().Name = "MessageBoxForm"), "Meldung")
         Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-        box.Invoke(New Action(Sub() box.Close()))
+        box.BeginInvoke(New Action(Sub() box.DialogResult = DialogResult.OK))
+        Warte(Function() If(box.Visible, Nothing, box), "Meldung geschlossen")
         Return text
     End Function
 
@@ -70,6 +75,7 @@ Public Class Programm
 
     ''' <summary>Drückt einen Knopf; ohne zu warten, denn sein Handler kann eine Meldung zeigen.</summary>
     Public Sub Klicke(ByVal f As Form, ByVal name As String)
+        Warte(Function() If(f.Enabled, f, Nothing), name & " bedienbar")
         f.BeginInvoke(New Action(Sub() CType(Feld(f, name), Button).PerformClick()))
     End Sub
 
@@ -79,7 +85,13 @@ Public Class Programm
 
     ''' <summary>Beantwortet den Speichern-Dialog mit dem Dateinamen.</summary>
     Public Sub Speichere(ByVal datei As String)
-        Dim dialog As Form = Warte(Function() OffenesFormular(Function(f) f.GetType().Name.Contains("FileDialog")), "Dateidialog")
-        Console.Error.WriteLine(dialog.GetType().FullName)
+        Dim dialog As Form = Warte(Function() OffenesFormular(Function(f) f.GetType().Name = "DialogForm"), "Dateidialog")
+        Dim besitzer As Object = dialog.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
+        Dim name As ComboBox = CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(besitzer), ComboBox)
+        Dim knopf As Button = CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(besitzer), Button)
+        dialog.BeginInvoke(New Action(Sub()
+                                          name.Text = datei
+                                          knopf.PerformClick()
+                                      End Sub))
     End Sub
 End Class

@@ -23,15 +23,16 @@ Module Pruefstand
             info.EnvironmentVariables("MONO_PATH") = Path.Combine(Bereit, "femap")
             Dim p As Process = Process.Start(info)
             Dim fehler As Threading.Tasks.Task(Of String) = p.StandardError.ReadToEndAsync()
-            Dim ausgabe As String = p.StandardOutput.ReadToEnd()
+            Dim ausgabe As Threading.Tasks.Task(Of String) = p.StandardOutput.ReadToEndAsync()
             Dim fertig As Boolean = p.WaitForExit(120000)
             If Not fertig Then p.Kill()
+            p.WaitForExit()
             If fertig AndAlso p.ExitCode = 0 Then
                 bestanden += 1
                 Console.WriteLine("ok     " & name)
             Else
                 fehlgeschlagen += 1
-                Console.WriteLine("FEHLER " & name & If(fertig, "", " (Zeit überschritten)") & vbLf & ausgabe & fehler.Result)
+                Console.WriteLine("FEHLER " & name & If(fertig, "", " (Zeit überschritten)") & vbLf & ausgabe.Result & fehler.Result)
             End If
         Next
         Console.WriteLine(bestanden & " passed, " & fehlgeschlagen & " failed")

@@ -297,10 +297,12 @@ Public Class Form1
         ergjh = femap.feDelete(FT_Element, meshelem.ID)
 
         'Hilfsgruppe löschen
+        ergjh = meshelem.Clear
         ergjh = meshelem.Add(group.ID)
         ergjh = femap.feDelete(FT_Group, meshelem.ID)
 
         'Plot-Planar Eigenschaft löschen
+        ergjh = meshelem.Clear
         ergjh = meshelem.Add(propID)
         ergjh = femap.feDelete(FT_PROPERTY, meshelem.ID)
 
