@@ -32,7 +32,7 @@ Module InstallationTests
         Dim text As String = Nothing
         Programm.Starte("ToolsEinbinden.exe", Sub(b)
                                                    Dim f As Form = b.Formular("Form2")
-                                                   b.WarteBis(Function() b.Feld(f, "cmdfertigOK").Visible, "OK")
+                                                   b.WarteBis(Function() b.Feld(f, "lblDateipfad").Text <> "lblDateipfad" AndAlso b.Feld(f, "cmdfertigOK").Visible, "Ende der Suche")
                                                    text = If(b.Feld(f, "lblsuchen").Visible, b.Feld(f, "lblsuchen").Text & " | ", "") & b.Feld(f, "lblDateipfad").Text
                                                    f.Invoke(New Action(AddressOf f.Close))
                                                End Sub)

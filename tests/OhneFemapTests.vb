@@ -37,7 +37,7 @@ Module OhneFemapTests
         Environment.SetEnvironmentVariable("FEMAP_MODEL", Nothing)
         Programm.Starte("ToolsEinbinden.exe", Sub(p)
                                                    Dim f As Form = p.Formular("Form2")
-                                                   p.WarteBis(Function() p.Feld(f, "cmdfertigOK").Visible, "OK")
+                                                   p.WarteBis(Function() p.Feld(f, "lblDateipfad").Text <> "lblDateipfad" AndAlso p.Feld(f, "cmdfertigOK").Visible, "Ende der Suche")
                                                    Dim text As String = p.Feld(f, "lblDateipfad").Text
                                                    Pruefe(text.StartsWith("F E H L E R: FEMAP ist nicht gestartet!"), text)
                                                    p.Klicke(f, "cmdfertigOK")
