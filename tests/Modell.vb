@@ -17,6 +17,15 @@ Public Class Modell
         Return Saetze(art).Find(Function(z) z.StartsWith(id & " "))
     End Function
 
+    ''' <summary>Ein Ergebnisvektor des Satzes mit den Werten je Element- oder Knoten-ID (id, Wert, id, Wert, ...).</summary>
+    Public Shared Function Vektor(ByVal satz As Integer, ByVal vektorID As Integer, ParamArray idWert As Double()) As List(Of String)
+        Dim z As New List(Of String) From {"vector " & satz & " " & vektorID & " V" & vektorID}
+        For i As Integer = 0 To idWert.Length - 1 Step 2
+            z.Add("value " & satz & " " & vektorID & " " & idWert(i) & " " & idWert(i + 1).ToString(CultureInfo.InvariantCulture))
+        Next
+        Return z
+    End Function
+
     ''' <summary>2 x 2 x 2 Würfel (brick8, Eigenschaft 1) aus 27 Knoten; Knoten 14 liegt innen.</summary>
     Public Shared Function Wuerfel() As List(Of String)
         Dim z As New List(Of String)

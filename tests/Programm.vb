@@ -12,6 +12,8 @@ Public Class Programm
         Console.SetIn(New StringReader(eingabe))
         Console.SetOut(p.Ausgabe)
         Dim t As New Thread(Sub()
+                                ' Aufrufe aus diesem Thread laufen mit der Kultur des Programms, nicht mit der des Tests
+                                ExecutionContext.SuppressFlow()
                                 Try
                                     bedienung(p)
                                 Catch ex As Exception
@@ -71,6 +73,11 @@ Public Class Programm
 
     Public Sub Setze(ByVal f As Form, ByVal name As String, ByVal text As String)
         f.Invoke(New Action(Sub() Feld(f, name).Text = text))
+    End Sub
+
+    ''' <summary>Hakt ein Kästchen oder einen Optionsknopf an (oder ab).</summary>
+    Public Sub Haken(ByVal f As Form, ByVal name As String, Optional ByVal wert As Boolean = True)
+        f.Invoke(New Action(Sub() CObj(Feld(f, name)).Checked = wert))
     End Sub
 
     ''' <summary>Drückt einen Knopf; ohne zu warten, denn sein Handler kann eine Meldung zeigen.</summary>
