@@ -22,8 +22,7 @@ Module OberflplatesTests
         Dim p As Programm = Programm.Starte("winLIFE/oberflplates.exe", Sub(b)
                                                                             Dim f As Form = b.Formular("Form1")
                                                                             Kopfdaten(b, f, "5", "0.002")
-                                                                            Thread.Sleep(500)
-                                                                            Gleich(2, CType(b.Feld(f, "LB_BOX"), ListBox).Items.Count, "Materialliste")
+                                                                            b.WarteBis(Function() CType(b.Feld(f, "LB_BOX"), ListBox).Items.Count = 2, "Materialliste")
                                                                             b.Waehle(f, "LB_BOX", 1)
                                                                         End Sub, "3")
         Gleich("3 17 4 5 5 6 7 8", Modell.Satz("elem", 3), "Platte")
@@ -57,17 +56,19 @@ Module OberflplatesTests
                                                     End Sub)
     End Sub
 
+    ''' <summary>Ein Material wählen und die Meldung lesen (Nothing: keine, die Auswahl bleibt leer);
+    ''' danach steht das Modell wie vorher.</summary>
     Private Sub Abbruch(ByVal z As List(Of String), ByVal meldung As String)
         Modell.Neu(z)
         Dim vorher As String = File.ReadAllText(Modell.Datei)
         Programm.Starte("winLIFE/oberflplates.exe", Sub(b)
                                                         Dim f As Form = b.Formular("Form1")
                                                         Kopfdaten(b, f, "5", "1")
-                                                        Thread.Sleep(500)
+                                                        b.WarteBis(Function() CType(b.Feld(f, "LB_BOX"), ListBox).Items.Count > 0, "Materialliste")
                                                         b.Waehle(f, "LB_BOX", 0)
-                                                        Gleich(meldung, b.Meldung(), "Meldung")
+                                                        If meldung IsNot Nothing Then Gleich(meldung, b.Meldung(), "Meldung") Else b.WarteBis(Function() b.Feld(f, "GB_1").Visible, "Kopfdaten")
                                                         b.Klicke(f, "B_Abbrechen")
-                                                    End Sub)
+                                                    End Sub, "")
         Gleich(vorher, File.ReadAllText(Modell.Datei), "Modell")
     End Sub
 
@@ -85,16 +86,6 @@ Module OberflplatesTests
 
     ''' <summary>Leere Auswahl: Hilfsplatten, Hilfsgruppe und beide Eigenschaften wieder fort.</summary>
     Public Sub LeereAuswahl()
-        Modell.Neu(Modell003("view 1 0 0 0 0", "matl 1 Stahl"))
-        Dim vorher As String = File.ReadAllText(Modell.Datei)
-        Programm.Starte("winLIFE/oberflplates.exe", Sub(b)
-                                                        Dim f As Form = b.Formular("Form1")
-                                                        Kopfdaten(b, f, "5", "1")
-                                                        Thread.Sleep(500)
-                                                        b.Waehle(f, "LB_BOX", 0)
-                                                        Thread.Sleep(1000)
-                                                        b.Klicke(f, "B_Abbrechen")
-                                                    End Sub, "")
-        Gleich(vorher, File.ReadAllText(Modell.Datei), "Modell")
+        Abbruch(Modell003("view 1 0 0 0 0", "matl 1 Stahl"), Nothing)
     End Sub
 End Module

@@ -3,9 +3,10 @@
 Module WinLIFEexportTests
     Private Ausgabe As String
 
-    ''' <summary>Lastfall wählen, einstellen, Weiter, Start, Datei, Ergebnissätze wählen, exportieren;
-    ''' gibt die Zeilen der Datei zurück (Nothing: keine Datei).</summary>
-    Private Function Exportiere(ByVal z As IEnumerable(Of String), ByVal lastfall As String, ByVal einstellen As Action(Of Programm, Form), ParamArray saetze As Integer()) As String()
+    ''' <summary>Lastfall wählen, einstellen, Weiter, Start, Datei, Ergebnissätze wählen (ohne Angabe den
+    ''' ersten), exportieren, danach bedienen; gibt die Zeilen der Datei zurück (Nothing: keine Datei).</summary>
+    Private Function Exportiere(ByVal z As IEnumerable(Of String), ByVal lastfall As String, ByVal einstellen As Action(Of Programm, Form),
+                                Optional ByVal saetze As Integer() = Nothing, Optional ByVal danach As Action(Of Programm, Form) = Nothing) As String()
         Modell.Neu(z)
         Dim datei As String = Path.Combine(Path.GetTempPath(), "winlife-test-" & Process.GetCurrentProcess().Id & ".LST")
         If File.Exists(datei) Then File.Delete(datei)
@@ -17,10 +18,11 @@ Module WinLIFEexportTests
                                                                    b.Klicke(f, "B_Start")
                                                                    b.Speichere(datei)
                                                                    b.WarteBis(Function() b.Feld(f, "LB_OUTPUTSET").Visible, "Ergebnissätze")
-                                                                   For Each i As Integer In saetze
+                                                                   For Each i As Integer In If(saetze, {0})
                                                                        b.Waehle(f, "LB_OUTPUTSET", i)
                                                                    Next
                                                                    b.Klicke(f, "tb_selection")
+                                                                   If danach IsNot Nothing Then danach(b, f)
                                                                End Sub).Ausgabe.ToString()
         Return If(File.Exists(datei), File.ReadAllLines(datei), Nothing)
     End Function
@@ -44,7 +46,7 @@ Module WinLIFEexportTests
 
     ''' <summary>Einachsig: Hauptspannungen der Oberflächenknoten der Solids und der Plattenknoten, je Satz.</summary>
     Public Sub Einachsig()
-        Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_UNI", Nothing, 0, 1)
+        Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_UNI", Nothing, {0, 1})
         Gleich("winLIFE UNI NODE S1 S2 S3", zeilen(0), "Kopf")
         Gleich(61, zeilen.Length, "Zeilen: je Satz 26 Oberflächen- und 4 Plattenknoten")
         Gleich("1 1 110 10 0", zeilen(1), "Solidknoten")
@@ -61,7 +63,7 @@ Module WinLIFEexportTests
                                                                              b.Setze(f, "E_X", "4.5")
                                                                              b.Setze(f, "E_Y", "1")
                                                                              b.Setze(f, "E_Z", "-10")
-                                                                         End Sub, 0)
+                                                                         End Sub)
         Gleich("winLIFE MULTI NODE SXX SYY SZZ SXY SYZ SZX", zeilen(0), "Kopf")
         Gleich("1 1 100 20 0 30 0 0", zeilen(1), "Solidknoten")
         Gleich("1 28 -10 -50 0 -5 0 0", zeilen(27), "Plattenknoten")
@@ -69,7 +71,7 @@ Module WinLIFEexportTests
 
     ''' <summary>Methode Maximum: je Komponente der betragsgrößte Wert der Elemente am Knoten.</summary>
     Public Sub Maximum()
-        Dim zeilen As String() = Exportiere(Streifen(-120), "RB_multi", Sub(b, f) b.Haken(f, "RB_MAX"), 0)
+        Dim zeilen As String() = Exportiere(Streifen(-120), "RB_multi", Sub(b, f) b.Haken(f, "RB_MAX"))
         Gleich("1 5 -120 0 0 0 0 0", zeilen(5), "Knoten 5 zwischen 100 und -120")
     End Sub
 
@@ -96,7 +98,7 @@ Module WinLIFEexportTests
 
     ''' <summary>Schweißnaht, linear: Knoten 2 (Naht) wird 1,67 * 90 (Knoten 5 bei 0,4t) - 0,67 * 70 (Knoten 8 bei 1,0t) = 103,4.</summary>
     Public Sub Schweissnaht()
-        Dim zeilen As String() = Exportiere(Streifen(80), "RB_WELDET", Nothing, 0)
+        Dim zeilen As String() = Exportiere(Streifen(80), "RB_WELDET", Nothing)
         Gleich("winLIFE WELDET NODE SXX SYY SZZ SXY SYZ SZX NX NY NZ", zeilen(0), "Kopf")
         Gleich("1 2 103.4 0 0 0 0 0 0 0 1", zeilen(2), "Nahtknoten")
         Gleich("1 5 90 0 0 0 0 0 0 0 1", zeilen(5), "Knoten in der Mitte bleibt")
@@ -114,7 +116,7 @@ Module WinLIFEexportTests
         z.AddRange({"elem 1 17 4 1 1 2 5 4", "elem 2 17 4 1 2 3 6 5", "elem 3 17 4 1 4 5 8 7", "elem 4 17 4 1 5 6 9 8", "prop 1 17 1 2 Blech", "outset 1 LF1"})
         z.AddRange(Modell.Vektor(1, 7020, 1, 100, 2, 100, 3, 60, 4, 60))
         z.AddRange(Modell.Vektor(1, 7420, 1, -50, 2, -50, 3, -30, 4, -30))
-        Dim zeilen As String() = Exportiere(z, "RB_UNI", Sub(b, f) b.Haken(f, "CB_SPGR"), 0)
+        Dim zeilen As String() = Exportiere(z, "RB_UNI", Sub(b, f) b.Haken(f, "CB_SPGR"))
         Gleich("winLIFE UNI NODE S1 S2 S3 SPGR", zeilen(0), "Kopf")
         Gleich("1 2 100 0 0 0.2", zeilen(2), "Randknoten")
         Gleich("1 5 80 0 0 1.5", zeilen(5), "innerer Knoten")
@@ -129,7 +131,7 @@ Module WinLIFEexportTests
         z.InsertRange(0, {"version 1141"})
         z.AddRange({"prop 1 25 1 0 Volumen", "outset 1 LF1"})
         z.AddRange(Modell.Vektor(1, 60011, 1, 100, 2, 100, 3, 100, 4, 100, 5, 40, 6, 40, 7, 40, 8, 40))
-        Dim zeilen As String() = Exportiere(z, "RB_SPGR_MULTI", Nothing, 0)
+        Dim zeilen As String() = Exportiere(z, "RB_SPGR_MULTI", Nothing)
         Gleich("winLIFE SPGR_MULTI NODE SXX SYY SZZ SXY SYZ SZX SPGR", zeilen(0), "Kopf")
         Gleich("1 1 100 0 0 0 0 0 0.173205", zeilen(1), "Ecke")
         Gleich("1 5 100 0 0 0 0 0 0.3", zeilen(5), "Mitte unten")
@@ -141,7 +143,7 @@ Module WinLIFEexportTests
         Dim z As List(Of String) = Modell.Wuerfel()
         z.InsertRange(0, {"version 1141"})
         z.AddRange({"prop 1 25 1 0 Volumen", "group 2 25 Rz", "groupnodes 2 1 2 3", "group 4 Rand", "groupnodes 4 1 27", "outset 1 LF1"})
-        Dim zeilen As String() = Exportiere(z, "RB_SPGR_RA", Nothing, 0)
+        Dim zeilen As String() = Exportiere(z, "RB_SPGR_RA", Nothing)
         Gleich("winLIFE SPGR_RA NODE X Y Z SXX SYY SZZ SXY SYZ SZX OFI", zeilen(0), "Kopf")
         Gleich("1 1 0 0 0 0 0 0 0 0 0 2", zeilen(1), "Knoten 1 in den Gruppen 2 und 4")
         Gleich("1 14 1 1 1 0 0 0 0 0 0 0", zeilen(14), "innerer Knoten")
@@ -156,7 +158,7 @@ Module WinLIFEexportTests
         Dim zeilen As String() = Exportiere(z, "RB_UserDefinition", Sub(b, f)
                                                                        b.Haken(f, "CB_TEMPERATUR")
                                                                        b.Haken(f, "CB_OBERFLRAU")
-                                                                   End Sub, 0)
+                                                                   End Sub)
         Gleich("winLIFE USER NODE S1 S2 S3 TEMP RAU", zeilen(0), "Kopf")
         Gleich("1 2 100 0 0 20 12.5", zeilen(2), "Knoten 2")
         Gleich("1 4 90 0 0 0 0", zeilen(4), "Knoten 4 ohne Gruppe")
@@ -164,7 +166,7 @@ Module WinLIFEexportTests
 
     ''' <summary>Hot Spot: Elementergebnisse der Platte, in globale Achsen gedreht, mit ihrer Normalen.</summary>
     Public Sub HotSpot()
-        Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_HOTSPOT", Nothing, 0)
+        Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_HOTSPOT", Nothing)
         Gleich("winLIFE HOTSPOT ELEMENT SXX SYY SZZ SXY SYZ SZX NX NY NZ", zeilen(0), "Kopf")
         Gleich("1 9 10 50 0 -5 0 0 0 0 1", zeilen(1), "Platte")
         Gleich(2, zeilen.Length, "nur die Platte")
@@ -172,7 +174,7 @@ Module WinLIFEexportTests
 
     ''' <summary>Schnellprüfung: keine Datei, die Meldung nennt Elemente und größte Hauptspannung.</summary>
     Public Sub Schnellpruefung()
-        Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_HOTSPOT", Sub(b, f) b.Haken(f, "CB_QUICKCHECK"), 0)
+        Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_HOTSPOT", Sub(b, f) b.Haken(f, "CB_QUICKCHECK"))
         Gleich(Nothing, zeilen, "Datei")
         Pruefe(Ausgabe.Contains("[0] Schnellprüfung: 1 Elemente, größte Hauptspannung 50.615528"), Ausgabe)
     End Sub
@@ -184,28 +186,20 @@ Module WinLIFEexportTests
         Dim zeilen As String() = Exportiere(z, "RB_UNI", Sub(b, f)
                                                             b.Haken(f, "CB_Export")
                                                             b.Setze(f, "E_GRUPPE", "6")
-                                                        End Sub, 0)
+                                                        End Sub)
         Gleich(String.Join("|", {"winLIFE UNI NODE S1 S2 S3", "1 1 100 0 0", "1 2 100 0 0", "1 4 100 0 0", "1 5 100 0 0"}), String.Join("|", zeilen), "Datei")
     End Sub
 
     ''' <summary>Eine Gruppe ohne exportierte Elemente: Meldung, keine Datei.</summary>
     Public Sub LeereGruppe()
-        Modell.Neu(Streifen(80))
-        Dim datei As String = Path.Combine(Path.GetTempPath(), "winlife-test-" & Process.GetCurrentProcess().Id & ".LST")
-        Programm.Starte("winLIFE/winLIFEexport.exe", Sub(b)
-                                                         Dim f As Form = b.Formular("Form1")
-                                                         b.Haken(f, "CB_Export")
-                                                         b.Setze(f, "E_GRUPPE", "6")
-                                                         b.Klicke(f, "Button1")
-                                                         b.Klicke(f, "B_Start")
-                                                         b.Speichere(datei)
-                                                         b.WarteBis(Function() b.Feld(f, "LB_OUTPUTSET").Visible, "Ergebnissätze")
-                                                         b.Waehle(f, "LB_OUTPUTSET", 0)
-                                                         b.Klicke(f, "tb_selection")
-                                                         Gleich("Die Gruppe enthält keines der exportierten Elemente.", b.Meldung(), "Meldung")
-                                                         Pruefe(Not File.Exists(datei), "Datei")
-                                                         b.Klicke(f, "B_ABBRECHEN")
-                                                     End Sub)
+        Dim zeilen As String() = Exportiere(Streifen(80), "RB_UNI", Sub(b, f)
+                                                                      b.Haken(f, "CB_Export")
+                                                                      b.Setze(f, "E_GRUPPE", "6")
+                                                                  End Sub, danach:=Sub(b, f)
+                                                                                      Gleich("Die Gruppe enthält keines der exportierten Elemente.", b.Meldung(), "Meldung")
+                                                                                      b.Klicke(f, "B_ABBRECHEN")
+                                                                                  End Sub)
+        Gleich(Nothing, zeilen, "Datei")
     End Sub
 
     ''' <summary>B_Start ohne Ergebnissätze, und mehrachsig mit Transformation ohne Bezugspunkt: Meldung.</summary>
