@@ -36,4 +36,12 @@ Module NahtgruppeTests
         Gleich(0, Modell.Saetze("group").Count, "Gruppen")
         Pruefe(ausgabe.Contains("[3] 0 weld seam groups created."), ausgabe)
     End Sub
+
+    ''' <summary>Button1 schließt, ohne etwas zu ändern.</summary>
+    Public Sub Schliessen()
+        Modell004()
+        Dim vorher As String = File.ReadAllText(Modell.Datei)
+        Programm.Starte("winLIFE/nahtgruppe.exe", Sub(b) b.Klicke(b.Formular("Form1"), "Button1"))
+        Gleich(vorher, File.ReadAllText(Modell.Datei), "Modell")
+    End Sub
 End Module

@@ -2,6 +2,7 @@
 ''' erwarteten Werte sind von Hand aus den kleinen Modellen gerechnet.</summary>
 Module WinLIFEexportTests
     Private Ausgabe As String
+    Private Ergebnissaetze As String
 
     ''' <summary>Lastfall wählen, einstellen, Weiter, Start, Datei, Ergebnissätze wählen (ohne Angabe den
     ''' ersten), exportieren, danach bedienen; gibt die Zeilen der Datei zurück (Nothing: keine Datei).</summary>
@@ -18,6 +19,7 @@ Module WinLIFEexportTests
                                                                    b.Klicke(f, "B_Start")
                                                                    b.Speichere(datei)
                                                                    b.WarteBis(Function() b.Feld(f, "LB_OUTPUTSET").Visible, "Ergebnissätze")
+                                                                   Ergebnissaetze = String.Join("|", CType(b.Feld(f, "LB_OUTPUTSET"), ListBox).Items.Cast(Of String)())
                                                                    For Each i As Integer In If(saetze, {0})
                                                                        b.Waehle(f, "LB_OUTPUTSET", i)
                                                                    Next
@@ -47,6 +49,7 @@ Module WinLIFEexportTests
     ''' <summary>Einachsig: Hauptspannungen der Oberflächenknoten der Solids und der Plattenknoten, je Satz.</summary>
     Public Sub Einachsig()
         Dim zeilen As String() = Exportiere(SolidUndPlatte(), "RB_UNI", Nothing, {0, 1})
+        Gleich("1     LF1|2     LF2", Ergebnissaetze, "Liste der Ergebnissätze")
         Gleich("winLIFE UNI NODE S1 S2 S3", zeilen(0), "Kopf")
         Gleich(61, zeilen.Length, "Zeilen: je Satz 26 Oberflächen- und 4 Plattenknoten")
         Gleich("1 1 110 10 0", zeilen(1), "Solidknoten")
