@@ -26,9 +26,6 @@ Public Class model
     ' und eine einzelne Entität nicht verwechselt.
     Friend NaechsteSetID As Integer = 1000001
 
-    Public Sub New()
-    End Sub
-
     Public Sub New(ByVal modelldatei As String)
         Datei = modelldatei
         For Each zeile As String In File.ReadAllLines(Datei)

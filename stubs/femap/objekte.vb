@@ -139,7 +139,6 @@ End Class
 
 Public Class feNode
     Private ReadOnly m As model
-    Public ID As Integer
     Public x, y, z As Double
 
     Friend Sub New(ByVal modell As model)
@@ -148,7 +147,6 @@ Public Class feNode
 
     Public Function [Get](ByVal knotenID As Integer) As Integer
         If Not m.Knoten.ContainsKey(knotenID) Then Return model.FE_NOT_EXIST
-        ID = knotenID
         x = m.Knoten(knotenID)(0)
         y = m.Knoten(knotenID)(1)
         z = m.Knoten(knotenID)(2)
@@ -158,7 +156,7 @@ End Class
 
 Public Class feElem
     Private ReadOnly m As model
-    Public ID, type, topology, propID As Integer
+    Public type, topology, propID As Integer
     Private Slots(19) As Integer
 
     Friend Sub New(ByVal modell As model)
@@ -174,7 +172,6 @@ Public Class feElem
     Public Function [Get](ByVal elemID As Integer) As Integer
         If Not m.Elemente.ContainsKey(elemID) Then Return model.FE_NOT_EXIST
         Dim el = m.Elemente(elemID)
-        ID = elemID
         type = el.Typ
         topology = el.Topologie
         propID = el.PropID
@@ -185,7 +182,7 @@ End Class
 
 Public Class feProp
     Private ReadOnly m As model
-    Public ID, type, matlID As Integer
+    Public type, matlID As Integer
     Public title As String = ""
     Private Werte(9) As Double
 
@@ -205,7 +202,6 @@ Public Class feProp
     Public Function [Get](ByVal propID As Integer) As Integer
         If Not m.Eigenschaften.ContainsKey(propID) Then Return model.FE_NOT_EXIST
         Dim p = m.Eigenschaften(propID)
-        ID = propID
         type = p.Typ
         matlID = p.MatlID
         title = p.Titel
@@ -214,7 +210,6 @@ Public Class feProp
     End Function
 
     Public Function Put(ByVal propID As Integer) As Integer
-        ID = propID
         m.Eigenschaften(propID) = New Eigenschaftsdaten With {.Typ = type, .MatlID = matlID, .Titel = title, .Werte = CType(Werte.Clone(), Double())}
         Return model.FE_OK
     End Function
@@ -337,7 +332,7 @@ End Class
 ''' <summary>Eine Ansicht: Darstellungsmodus, verformt, angezeigte Gruppe und Draw(9).</summary>
 Public Class feView
     Private ReadOnly m As model
-    Public ID, Mode, Deformed, Group As Integer
+    Public Mode, Deformed, Group As Integer
     Private Zeichnen9 As Boolean
 
     Friend Sub New(ByVal modell As model)
@@ -356,7 +351,6 @@ Public Class feView
     Public Function [Get](ByVal viewID As Integer) As Integer
         Dim a As Integer() = m.Ansichten.Find(Function(v) v(0) = viewID)
         If a Is Nothing Then Return model.FE_NOT_EXIST
-        ID = viewID
         Mode = a(1)
         Deformed = a(2)
         Group = a(3)
