@@ -90,6 +90,22 @@ Module InstallationTests
         PruefeInstallation()
     End Sub
 
+    ''' <summary>Aus einem Ordner ohne winLIFE\ gestartet: das Kopieren scheitert, FEMAP ist danach nicht
+    ''' gesperrt (es schreibt das Modell zurück), ein Menü entsteht nicht.</summary>
+    Public Sub FehlendeDateien()
+        Modell005(True, {"menu 1 0 1 File"})
+        Environment.CurrentDirectory = Directory.CreateDirectory(Ziel & "leer").FullName
+        File.SetLastWriteTime(Modell.Datei, New Date(2000, 1, 1))
+        Try
+            Programm.Starte("ToolsEinbinden.exe", Sub(b)
+                                                   End Sub)
+        Catch ex As TargetInvocationException
+            Pruefe(TypeOf ex.InnerException Is IOException, ex.ToString())
+        End Try
+        Pruefe(File.GetLastWriteTime(Modell.Datei).Year > 2000, "FEMAP entsperrt")
+        Gleich(1, Modell.Saetze("menu").Count, "Menüs")
+    End Sub
+
     Public Sub OhneExePath()
         Modell005(False, {})
         Gleich("!! Keine Femap Installation gefunden  !!", Installiere(), "Fenster")

@@ -1,12 +1,15 @@
 ''' <summary>004 nahtgruppe.exe: Elementgruppen je Paar von Platteneigenschaften an einer Naht.</summary>
 Module NahtgruppeTests
     ''' <summary>Zwei Bleche (Eigenschaften 2 und 3) stoßen an den Knoten 3 und 6 zusammen; Element 4
-    ''' (Eigenschaft 2) liegt abseits der Naht.</summary>
-    Private Sub Modell004()
-        Modell.Neu({"version 1141", "node 1 0 0 0", "node 2 1 0 0", "node 3 2 0 0", "node 4 0 1 0", "node 5 1 1 0", "node 6 2 1 0",
+    ''' (Eigenschaft 2) liegt abseits der Naht. Mit zweiterNaht stößt Element 5 (Eigenschaft 4) an den
+    ''' Knoten 9 und 10 an Element 4, und es gibt schon eine Gruppe 12 mit Element 1.</summary>
+    Private Sub Modell004(Optional ByVal zweiteNaht As Boolean = False)
+        Dim z As New List(Of String) From {"version 1141", "node 1 0 0 0", "node 2 1 0 0", "node 3 2 0 0", "node 4 0 1 0", "node 5 1 1 0", "node 6 2 1 0",
                     "node 7 2 0 1", "node 8 2 1 1", "node 9 -1 0 0", "node 10 -1 1 0",
                     "elem 1 17 4 2 1 2 5 4", "elem 2 17 4 2 2 3 6 5", "elem 3 17 4 3 3 6 8 7", "elem 4 17 4 2 9 1 4 10",
-                    "prop 2 17 1 2 Blech 2", "prop 3 17 1 3 Blech 3", "matl 1 Stahl", "view 1 0 0 0 0"})
+                    "prop 2 17 1 2 Blech 2", "prop 3 17 1 3 Blech 3", "matl 1 Stahl", "view 1 0 0 0 0"}
+        If zweiteNaht Then z.AddRange({"node 11 -1 0 1", "node 12 -1 1 1", "elem 5 17 4 4 9 10 12 11", "prop 4 17 1 4 Blech 4", "group 12 Alt", "groupelems 12 1"})
+        Modell.Neu(z)
     End Sub
 
     Private Function Starte(ByVal auswahl As String) As String
@@ -27,6 +30,17 @@ Module NahtgruppeTests
         Gleich("11 Naht_summary", Modell.Satz("group", 11), "Sammelgruppe")
         Gleich("11 2 3", Modell.Satz("groupelems", 11), "Elemente der Sammelgruppe")
         Pruefe(ausgabe.Contains("[0] 2 weld seam groups created."), ausgabe)
+    End Sub
+
+    ''' <summary>Zwei Nähte neben einer Gruppe mit höherer ID: die Sammelgruppe 12 hält genau die Elemente
+    ''' der Nahtgruppen 10 und 11 (nicht die der alten Gruppe 12), gezählt werden drei Gruppen.</summary>
+    Public Sub ZweiNaehte()
+        Modell004(True)
+        Dim ausgabe As String = Starte("1 2 3 4 5")
+        Gleich("11 Naht 2 - 4", Modell.Satz("group", 11), "zweite Nahtgruppe")
+        Gleich("11 4 5", Modell.Satz("groupelems", 11), "Elemente der zweiten Naht")
+        Gleich("12 2 3 4 5", Modell.Satz("groupelems", 12), "Elemente der Sammelgruppe")
+        Pruefe(ausgabe.Contains("[0] 3 weld seam groups created."), ausgabe)
     End Sub
 
     ''' <summary>Nur Elemente einer Eigenschaft: keine Gruppe, Meldung mit Schwere 3.</summary>

@@ -116,7 +116,7 @@ Module WinLIFEexportTests
                 z.Add("node " & (1 + i + 3 * j) & " " & i & " " & j & " 0")
             Next
         Next
-        z.AddRange({"elem 1 17 4 1 1 2 5 4", "elem 2 17 4 1 2 3 6 5", "elem 3 17 4 1 4 5 8 7", "elem 4 17 4 1 5 6 9 8", "prop 1 17 1 2 Blech", "outset 1 LF1"})
+        z.AddRange({"elem 1 17 4 1 1 2 5 4", "elem 2 17 4 1 2 3 6 5", "elem 3 17 4 1 4 5 8 7", "elem 4 17 4 1 5 6 9 8", "prop 1 17 1 2 Blech", "prop 5 17 1 1 Blech 5", "outset 1 LF1"})
         z.AddRange(Modell.Vektor(1, 7020, 1, 100, 2, 100, 3, 60, 4, 60))
         z.AddRange(Modell.Vektor(1, 7420, 1, -50, 2, -50, 3, -30, 4, -30))
         Dim zeilen As String() = Exportiere(z, "RB_UNI", Sub(b, f) b.Haken(f, "CB_SPGR"))
@@ -125,6 +125,7 @@ Module WinLIFEexportTests
         Gleich("1 5 80 0 0 1.5", zeilen(5), "innerer Knoten")
         Gleich(Nothing, Modell.Satz("prop", 9997), "Hilfseigenschaft")
         Gleich(4, Modell.Saetze("elem").Count, "Hilfselemente gelöscht")
+        Gleich("5 17 1 1 Blech 5", Modell.Satz("prop", 5), "Eigenschaft 5 wie das erste Hilfselement")
     End Sub
 
     ''' <summary>Würfel, unten Sxx 100, oben 40: Knoten 5 (Mitte unten) zum inneren Knoten 14 (70) im Abstand 1:
@@ -132,13 +133,14 @@ Module WinLIFEexportTests
     Public Sub GradientSolids()
         Dim z As List(Of String) = Modell.Wuerfel()
         z.InsertRange(0, {"version 1141"})
-        z.AddRange({"prop 1 25 1 0 Volumen", "outset 1 LF1"})
+        z.AddRange({"prop 1 25 1 0 Volumen", "prop 9 17 1 1 Blech 9", "outset 1 LF1"})
         z.AddRange(Modell.Vektor(1, 60011, 1, 100, 2, 100, 3, 100, 4, 100, 5, 40, 6, 40, 7, 40, 8, 40))
         Dim zeilen As String() = Exportiere(z, "RB_SPGR_MULTI", Nothing)
         Gleich("winLIFE SPGR_MULTI NODE SXX SYY SZZ SXY SYZ SZX SPGR", zeilen(0), "Kopf")
         Gleich("1 1 100 0 0 0 0 0 0.173205", zeilen(1), "Ecke")
         Gleich("1 5 100 0 0 0 0 0 0.3", zeilen(5), "Mitte unten")
         Gleich(27, zeilen.Length, "26 Oberflächenknoten")
+        Gleich("9 17 1 1 Blech 9", Modell.Satz("prop", 9), "Eigenschaft 9 wie die erste Hilfsplatte")
     End Sub
 
     ''' <summary>SPGR_RA: alle Knoten der Solids mit Koordinaten und Oberflächenindex (niedrigste Gruppe).</summary>
@@ -173,6 +175,22 @@ Module WinLIFEexportTests
         Gleich("winLIFE HOTSPOT ELEMENT SXX SYY SZZ SXY SYZ SZX NX NY NZ", zeilen(0), "Kopf")
         Gleich("1 9 10 50 0 -5 0 0 0 0 1", zeilen(1), "Platte")
         Gleich(2, zeilen.Length, "nur die Platte")
+    End Sub
+
+    ''' <summary>Von Hot Spot (Elementergebnisse) zu einer SPGR-Methode (nur Solids): Platten und
+    ''' Punktschweißungen bleiben gesperrt.</summary>
+    Public Sub MethodeNachHotSpot()
+        Modell.Neu({"version 1141"})
+        For Each methode As String In {"RB_SPGR_RA", "RB_SPGR_MULTI"}
+            Programm.Starte("winLIFE/winLIFEexport.exe", Sub(b)
+                                                             Dim f As Form = b.Formular("Form1")
+                                                             b.Haken(f, "RB_HOTSPOT")
+                                                             b.Haken(f, methode)
+                                                             Gleich(False, b.Feld(f, "CB_PLATE").Enabled, methode & ": Platten")
+                                                             Gleich(False, b.Feld(f, "CB_CWELD").Enabled, methode & ": Punktschweißungen")
+                                                             f.Invoke(New Action(AddressOf f.Close))
+                                                         End Sub)
+        Next
     End Sub
 
     ''' <summary>Schnellprüfung: keine Datei, die Meldung nennt Elemente und größte Hauptspannung.</summary>

@@ -13,10 +13,12 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
     Dim IDHold As Integer
     Dim propout As Object
     Dim valuesout(3) As Double
+    Dim Gradient As Integer
 
     ' Locks the application during the edit; every exit from here on must call feAppUnLock, or it
-    ' stays locked.
+    ' stays locked. A failure inside unlocks it too before the error goes on.
     femap.feAppLock()
+    Try
 
     set1 = femap.feSet
     set2 = femap.feSet
@@ -63,7 +65,7 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
 
     ' Val reads leading digits only: "12abc" gives 12, text with no leading digits gives 0, and
     ' "3.5" rounds to 4.
-    Dim Gradient As Integer = Val(E_ID.Text)
+    Gradient = Val(E_ID.Text)
 
     Dim Matgroup As Object
 
@@ -81,6 +83,7 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
     ' The elements using the temporary property are deleted before the property they reference.
     ret = set1.AddRule(IDHold, 23)
     ret = femap.feDelete(8, set1.ID)
+    ret = set1.Clear
     ret = set1.Add(IDHold)
     ret = femap.feDelete(11, set1.ID)
 
@@ -88,6 +91,10 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
     femap.feViewRedraw(0)
 
     femap.feAppUnLock()
+    Catch
+        femap.feAppUnLock()
+        Throw
+    End Try
 
     Dim Antwort As Integer = 0
     Dim txta As String = mg.GetString("txtgruppe") & _

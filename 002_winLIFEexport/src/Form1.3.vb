@@ -141,7 +141,11 @@ Partial Public Class Form1
             CB_Export.Enabled = True
             RB_Element.Enabled = False
             RB_Node.Enabled = True
+            ' Coming from element results, RB_Node_CheckedChanged enables plates and spot welds
+            ' again, so they are disabled once more.
             RB_Node.Checked = True
+            CB_PLATE.Enabled = False
+            CB_CWELD.Enabled = False
             RB_Element.Enabled = False
         End If
     End Sub
@@ -178,7 +182,11 @@ Partial Public Class Form1
             CB_Export.Enabled = True
             RB_Element.Enabled = False
             RB_Node.Enabled = True
+            ' Coming from element results, RB_Node_CheckedChanged enables plates and spot welds
+            ' again, so they are disabled once more.
             RB_Node.Checked = True
+            CB_PLATE.Enabled = False
+            CB_CWELD.Enabled = False
             RB_Element.Enabled = False
         End If
     End Sub

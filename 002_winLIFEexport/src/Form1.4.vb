@@ -155,8 +155,9 @@ MsgBoxStyle.OkOnly, rm.GetString("txtfehler"))
         nErr = fmPSetDel.AddRule(9997, FGD_ELEM_BYPROP)
 
         ' The set first holds what the by-property rule finds for 9997. These are deleted while
-        ' property 9997 still exists, and the property is removed afterwards.
+        ' property 9997 still exists; then the set is emptied and the property is removed.
         nErr = femap.feDelete(8, fmPSetDel.ID)
+        nErr = fmPSetDel.Clear
         nErr = fmPSetDel.Add(9997)
         nErr = femap.feDelete(FT_PROP, fmPSetDel.ID)
 
@@ -173,6 +174,7 @@ MsgBoxStyle.OkOnly, rm.GetString("txtfehler"))
         nErr = fmPSetDel.AddRule(C_PlotOnly, 24)
 
         nErr = femap.feDelete(8, fmPSetDel.ID)
+        nErr = fmPSetDel.Clear
         nErr = fmPSetDel.Add(9997)
         nErr = femap.feDelete(FT_PROP, fmPSetDel.ID)
 

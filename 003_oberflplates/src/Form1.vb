@@ -252,7 +252,7 @@ Public Class Form1
         'dann PlotPlanar-Elemente wieder löschen wenn nichts ausgewählt wurde
         'UND auch Neue Group Löschen
 
-        If presult <> -1 And anzsel < 1 Then
+        If presult <> -1 Or anzsel < 1 Then
             'löscht die erzeugten Plot-Planar-Elemente
             ergjh = meshelem.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
             ergjh = femap.feDelete(FT_Element, meshelem.ID)

@@ -182,7 +182,7 @@ Public Class Form1
 							el.title = E_TITLE.Text & Str(ln) & " -" & Str(lf)
 							el.SetAdd(8, elems.ID)
 							ok = el.NextEmptyID
-							ok = groupids.Add(ok)
+							ok = groupids.Add(LineNummer)
 							
 							ok = el.NextEmptyID
 							ok = el.Put(LineNummer)
@@ -206,7 +206,7 @@ Public Class Form1
 				
 				Dim lfaces As Long
 				
-				For lfaces = Val(E_ID.Text) To Val(E_ID.Text) + groupids.Count
+				For lfaces = Val(E_ID.Text) To Val(E_ID.Text) + groupids.Count - 1
 					ok = setnod.Clear
 					ok = setout.Clear
 					

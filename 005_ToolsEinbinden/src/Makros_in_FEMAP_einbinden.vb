@@ -20,6 +20,7 @@ Public Class Makros_in_FEMAP_einbinden
 
         'FEMAP soll nicht die Masseinheiten ändern, weil sonst der Zustand nicht gesichert werden kann
         Dim Applock As Integer = femap.feAppLock
+        Try
 
         'Bibbliotheken kopieren über FileSystemObject
         Dim oFSO As New System.IO.DirectoryInfo(".")
@@ -33,7 +34,7 @@ Public Class Makros_in_FEMAP_einbinden
         Dim sourcePfad$ = ".\winLIFE\"
 
         ' Overwrite is on so a rerun replaces older copies. A failing copy throws out of this
-        ' method before any menu change.
+        ' method before any menu change, after Femap is unlocked.
         System.IO.File.Copy(sourcePfad + "winLIFEexport.exe", pfad & "winLIFEexport.exe", True)
         System.IO.File.Copy(sourcePfad + "oberflplates.exe", pfad & "oberflplates.exe", True)
         System.IO.File.Copy(sourcePfad + "nahtgruppe.exe", pfad & "nahtgruppe.exe", True)
@@ -125,8 +126,10 @@ Public Class Makros_in_FEMAP_einbinden
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Elementliste ausgeben", "", spEvent)
         End If
 
+        Finally
         'Nach letztem Zugriff wieder entsperren
         Applock = femap.feAppUnLock()
+        End Try
     End Sub
 
 End Class

@@ -26,7 +26,7 @@ Partial Class Form1
         '
         'SaveFileDialog1
         '
-        Me.SaveFileDialog1.DefaultExt = "*.ele"
+        Me.SaveFileDialog1.DefaultExt = "ele"
         Me.SaveFileDialog1.Filter = "Export files (*.ele)|*.ele"
         Me.SaveFileDialog1.Title = "FEMAP - winLIFE Export Datei auswählen"
         '

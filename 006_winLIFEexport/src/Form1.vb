@@ -34,7 +34,8 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Only the GetObject failure is checked below; any later error is skipped silently.
+        ' Only the GetObject failure and a file that cannot be created (also a cancelled dialog)
+        ' are checked below; any other error is skipped silently.
         On Error Resume Next
         femap = GetObject(, "femap.model")
         Dim rm As New ResourceManager("winLIFEexport.strings", GetType(Form1).Assembly)
@@ -84,6 +85,11 @@ Public Class Form1
         ' an empty file.
         FileOpen(1, elementFile, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         FileClose(1)
+        If Err.Number <> 0 Then
+            femap.feAppUnlock()
+            Application.Exit()
+            Exit Sub
+        End If
 
         Dim resultFlag As Integer
 

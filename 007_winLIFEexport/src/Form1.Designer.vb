@@ -26,7 +26,7 @@ Partial Class Form1
         '
         'SaveFileDialog1
         '
-        Me.SaveFileDialog1.DefaultExt = "*.kno"
+        Me.SaveFileDialog1.DefaultExt = "kno"
         Me.SaveFileDialog1.Filter = "Export files (*.kno)|*.kno"
         Me.SaveFileDialog1.Title = "FEMAP - winLIFE Export Datei auswählen"
         '

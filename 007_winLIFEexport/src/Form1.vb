@@ -38,7 +38,8 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Only the Err check below reacts to failures; later errors are skipped silently.
+        ' Only the Err checks below react to failures (no FEMAP; a file that cannot be created,
+        ' also after a cancelled dialog); other errors are skipped silently.
         On Error Resume Next
         femap = GetObject(, "femap.model")
         Dim rm As System.Resources.ResourceManager
@@ -83,6 +84,11 @@ Public Class Form1
         ' contents, even when nothing is written.
         FileOpen(1, text, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         FileClose(1)
+        If Err.Number <> 0 Then
+            femap.feAppUnlock()
+            Application.Exit()
+            Exit Sub
+        End If
         knotenanzahl = 0
         ' Only a Select result of -1 writes nodes; otherwise knotenanzahl stays 0 and a warning
         ' follows.
