@@ -51,7 +51,7 @@ Module OberflgruppeTests
                                                         Dim f As Form = b.Formular("Form1")
                                                         b.Setze(f, "E_ID", "99999999999")
                                                         b.Klicke(f, "B_start")
-                                                        Thread.Sleep(3000)
+                                                        b.WarteBis(Function() File.GetLastWriteTime(Modell.Datei).Year > 2000, "FEMAP entsperrt")
                                                         f.Invoke(New Action(AddressOf f.Close))
                                                     End Sub)
         Pruefe(File.GetLastWriteTime(Modell.Datei).Year > 2000, "FEMAP entsperrt")

@@ -181,7 +181,6 @@ Public Class Form1
 							' 12 give "Seam 5 - 12".
 							el.title = E_TITLE.Text & Str(ln) & " -" & Str(lf)
 							el.SetAdd(8, elems.ID)
-							ok = el.NextEmptyID
 							ok = groupids.Add(LineNummer)
 							
 							ok = el.NextEmptyID
