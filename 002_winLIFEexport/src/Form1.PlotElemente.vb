@@ -53,11 +53,11 @@ MsgBoxStyle.OkOnly, rm.GetString("txtfehler"))
         fmPSetSurf = femap.feSet
 
         ' Get surface elements by type
-        nRule = fmPSetSurf.AddRule(25, 24)
-        nRule = fmPSetSurf.AddRule(C_SOLID_P, 24)
+        nRule = fmPSetSurf.AddRule(C_SOLID_L, FGD_ELEM_BYTYPE)
+        nRule = fmPSetSurf.AddRule(C_SOLID_P, FGD_ELEM_BYTYPE)
 
         'alle sichtbaren Elemente zufügen
-        nErr = fmDomainSurf.AddAll(7)
+        nErr = fmDomainSurf.AddAll(FT_NODE)
 
         ' Bei einem leeren Domaine gibt es keine Möglichkeit die Elemente zu bestimmen
         ' Wenn die Domaine leer ist, müsste eine Warnung ausgegeben werden
@@ -105,11 +105,11 @@ MsgBoxStyle.OkOnly, rm.GetString("txtfehler"))
         fmPSet = femap.feSet
 
         ' Get surface elements by type
-        nRule = fmPSet.AddRule(17, 24)
-        nRule = fmPSet.AddRule(C_Plate_P, 24)
+        nRule = fmPSet.AddRule(C_Plate_L, FGD_ELEM_BYTYPE)
+        nRule = fmPSet.AddRule(C_Plate_P, FGD_ELEM_BYTYPE)
 
         'alle sichtbaren Elemente zufügen
-        nErr = fmDomain.AddAll(7)
+        nErr = fmDomain.AddAll(FT_NODE)
 
         ' Bei einem leeren Domaine gibt es keine Möglichkeit die Elemente zu bestimmen
         ' Wenn die Domaine leer ist, müsste eine Warnung ausgegeben werden
@@ -156,7 +156,7 @@ MsgBoxStyle.OkOnly, rm.GetString("txtfehler"))
 
         ' The set first holds what the by-property rule finds for 9997. These are deleted while
         ' property 9997 still exists; then the set is emptied and the property is removed.
-        nErr = femap.feDelete(8, fmPSetDel.ID)
+        nErr = femap.feDelete(FT_ELEM, fmPSetDel.ID)
         nErr = fmPSetDel.Clear
         nErr = fmPSetDel.Add(9997)
         nErr = femap.feDelete(FT_PROP, fmPSetDel.ID)
@@ -171,9 +171,9 @@ MsgBoxStyle.OkOnly, rm.GetString("txtfehler"))
         fmPSetDel = femap.feSet
 
         'löschen
-        nErr = fmPSetDel.AddRule(C_PlotOnly, 24)
+        nErr = fmPSetDel.AddRule(C_PlotOnly, FGD_ELEM_BYTYPE)
 
-        nErr = femap.feDelete(8, fmPSetDel.ID)
+        nErr = femap.feDelete(FT_ELEM, fmPSetDel.ID)
         nErr = fmPSetDel.Clear
         nErr = fmPSetDel.Add(9997)
         nErr = femap.feDelete(FT_PROP, fmPSetDel.ID)

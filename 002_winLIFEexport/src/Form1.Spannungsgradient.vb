@@ -27,7 +27,7 @@ Partial Public Class Form1
 		Dim z0 As Double = node.Z
 		
 		alle_e.Clear()
-		alle_e.AddRule(nodeId, 25)
+		alle_e.AddRule(nodeId, FGD_ELEM_BYNODE)
 		
 		' Ringarrays für Haupt-Berechnung und Plausi-Check deklarieren:
 		Dim iring(200) As Integer
@@ -51,14 +51,14 @@ Partial Public Class Form1
 			
 			' Ring für den Durchgang mit der aktuellen Knoten - Elementgruppe (nodeId) aufbauen:
 			' (die Elem.-Gruppe muss erhalten bleiben!)
-			Dim top_array As Integer() = {0, 1, 2, 3, 4, 5, 6, 7, 8, 9, C_PlotOnly, FT_PROP, 12, 13, 14, 15, 16, 17, C_Plate_P, 19}
+			Dim top_array As Integer() = {0, 1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19}
 			
 			
 			elem.Get(elem_aktuell)
 			bestimme_array_topology(elem.topology, elem_top_aktuell, top_array)
 			Dim cnt As Integer
 			cnt = 0
-			' Only plot-only elements feed iring. Only plate types 17 and C_Plate_P feed iring2
+			' Only plot-only elements feed iring. Only plate types C_Plate_L and C_Plate_P feed iring2
 			' and the property list.
 			If elem.type = C_PlotOnly Then
 				
@@ -98,7 +98,7 @@ Partial Public Class Form1
 			cnt = 0
 			
 			' Kalibrierplattendicken
-			If elem.type = 17 Or elem.type = C_Plate_P Then
+			If elem.type = C_Plate_L Or elem.type = C_Plate_P Then
 				If check_ring_cnt = 0 Then
 					check_ring(0) = elem.propID
 					check_ring_cnt = 1

@@ -3,9 +3,6 @@ Option Explicit On
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Konstanten"
-#End Region
-
     ''' <summary>
     ''' Sets anz_node to the node count for the topology code and rewrites nar as the slot-to-value
     ''' table for the export's node order. nar is late bound under Option Strict Off and must be
@@ -29,10 +26,10 @@ Partial Public Class Form1
         nar(9) = 9
         'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
-        nar(C_PlotOnly) = C_PlotOnly
+        nar(10) = 10
         'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
-        nar(FT_PROP) = FT_PROP
+        nar(11) = 11
         'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         nar(12) = 12
         'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -47,7 +44,7 @@ Partial Public Class Form1
         nar(17) = 17
         'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
-        nar(C_Plate_P) = C_Plate_P
+        nar(18) = 18
         ' The identity reset above runs on every call, before any topology-specific rewrite, so a
         ' remap from the previous element never carries over. If nar is too short, the first
         ' failing write throws before anz_node is assigned.
@@ -99,7 +96,7 @@ Partial Public Class Form1
             ' Ten nodes. Slots 3 to 9 become 4, 8, 9, 10, 12, 13 and 14, so the values 3, 5, 6, 7
             ' and 11 do not appear in that range. Slots 10 to 18 stay identity.
             Case 10
-                anz_node = C_PlotOnly
+                anz_node = 10
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
                 nar(3) = 4
@@ -110,7 +107,7 @@ Partial Public Class Form1
                 nar(5) = 9
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                nar(6) = C_PlotOnly
+                nar(6) = 10
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
                 nar(7) = 12
@@ -142,16 +139,16 @@ Partial Public Class Form1
                 nar(7) = 9
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                nar(8) = C_PlotOnly
+                nar(8) = 10
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
                 nar(9) = 12
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
-                nar(C_PlotOnly) = 13
+                nar(10) = 13
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
-                nar(FT_PROP) = 14
+                nar(11) = 14
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
                 nar(12) = 16
@@ -160,11 +157,11 @@ Partial Public Class Form1
                 nar(13) = 17
                 'UPGRADE_WARNING: Couldn't resolve default property of object nar. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Incompatible expressions may be handled differently at runtime. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="1BC5A458-A21D-4A79-B921-9C2BAA55B168"'
-                nar(14) = C_Plate_P
+                nar(14) = 18
 
             ' Twenty nodes, with the table left as identity from slot 3 up.
             Case 12
-                anz_node = FGD_NODE_ONELEM
+                anz_node = 20
             ' Any other code, including 1 and negative values, gives zero nodes. nar still holds
             ' the identity reset.
             Case Else
