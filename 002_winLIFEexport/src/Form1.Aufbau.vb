@@ -540,7 +540,7 @@ Partial Public Class Form1
         Me.Button1.Visible = False
     End Sub
 
-    Private Sub Button_Start_Click(sender As Object, e As EventArgs) Handles B_Start.Click
+    Private Sub B_Start_Click(sender As Object, e As EventArgs) Handles B_Start.Click
         Dim rm As New System.Resources.ResourceManager("winLIFEexport.strings", GetType(Form1).Assembly)
 
         '*** Output-Sets werden abgespeichert in LB_OUTPUTSET ***

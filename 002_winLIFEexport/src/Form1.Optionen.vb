@@ -308,7 +308,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' This handler only shows the button. It never hides it again.
     ''' </summary>
-    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LB_OUTPUTSET.SelectedIndexChanged
+    Private Sub LB_OUTPUTSET_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LB_OUTPUTSET.SelectedIndexChanged
         tb_selection.Visible = True
     End Sub
 
