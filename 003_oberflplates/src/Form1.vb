@@ -3,7 +3,7 @@ Imports System 'für die .net-Funktionen
 Public Class Form1
     Dim femap 'enthält das aktuelle Femap-Modell
     Dim outset As Object 'ermöglicht die Arbeit mit Output-Sets
-    Dim ergjh as integer 'Hilfsfeld für die Rückgabewerte aller Api.Funktionen
+    Dim rueckgabe as integer 'Hilfsfeld für die Rückgabewerte aller Api.Funktionen
     Const FGDEF_Elem_byType As Integer = 24
     Const FGDEF_Node_onElement As Integer = 20
     Const FT_Element As Integer = 8
@@ -15,8 +15,8 @@ Public Class Form1
     Const C_Plate_L As Integer = 17
     Const C_Plate_P As Integer = 18
     Const FT_PROPERTY As Integer = 11
-    Const FT_SOLID_L As Integer = 25
-    Const FT_SOLID_P As Integer = 26
+    Const C_SOLID_L As Integer = 25
+    Const C_SOLID_P As Integer = 26
     Const FT_Group As Integer = 24
     ''' <summary>
     ''' These are fixed helper IDs. Property 9999 and group 9999 are overwritten and later deleted
@@ -59,7 +59,7 @@ Public Class Form1
         Dim sel As Integer = 0
         maxid = 0
         matliste = femap.feMatl
-        ergjh = matliste.GetTitleList(sel, maxid, anz, mats, tit) 'Liste der Materialien,
+        rueckgabe = matliste.GetTitleList(sel, maxid, anz, mats, tit) 'Liste der Materialien,
         'Namen und IDs geben. Wird für die Listbox benötigt
         LB_BOX.Items.Clear() 'Liste ist vorher immer leer - wegen Zähler
         If anz < 1 Then
@@ -91,7 +91,6 @@ Public Class Form1
         ' Verbindung mit femap herstellen
         If Err.Number Then 'wenn Fehler auftreten anstatt einen hinterfotzigen COMException zu erleiden
             'in einem modalen Dialog melden
-            Dim culture As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CurrentCulture()
             Dim resman As New System.Resources.ResourceManager("oberflplates.strings", GetType(Form1).Assembly)
 
             MsgBox(resman.GetString("txtfemap"), MsgBoxStyle.Exclamation, resman.GetString("txtfehler"))
@@ -139,7 +138,7 @@ Public Class Form1
         'Das View-Objekt herausfinden und den Ansichtsmodus ermitteln
         Dim ret As Integer
         Dim view = femap.feView
-        ergjh = femap.feAppGetActiveView(ret)
+        rueckgabe = femap.feAppGetActiveView(ret)
         view.Get(ret)
 
         'nur in den Modi dynamische Rotaton und Drahtgitter arbeiten
@@ -154,9 +153,9 @@ Public Class Form1
         outset = femap.feSet
 
         'ein Set mit den Solidelementen und ein Set mit allen Knoten aufstellen
-        ergjh = outset.AddRule(FT_SOLID_L, FGDEF_Elem_byType)
-        ergjh = outset.AddRule(FT_SOLID_P, FGDEF_Elem_byType)
-        ergjh = outset2.AddAll(FT_NODE)
+        rueckgabe = outset.AddRule(C_SOLID_L, FGDEF_Elem_byType)
+        rueckgabe = outset.AddRule(C_SOLID_P, FGDEF_Elem_byType)
+        rueckgabe = outset2.AddAll(FT_NODE)
 
         'abbrechen, wenn keine Knoten oder Solidelemente vorhanden sind
         If outset2.Count < 1 Or outset.Count < 1 Then
@@ -194,17 +193,17 @@ Public Class Form1
         edge(2) = 0
 
         'Die Elemente per feMeshEdgeMembers erzeugen
-        ergjh = femap.feMeshEdgeMembers(outset.ID, outset2.ID, propID, edge)
+        rueckgabe = femap.feMeshEdgeMembers(outset.ID, outset2.ID, propID, edge)
 
         'Plot-Planar-Elemente markieren um eine neue Group daraus zu definieren
-        ergjh = meshel.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
+        rueckgabe = meshel.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
 
 
         'Jetzt eine Gruppe anlegen.
         group = femap.feGroup 'Die neue Group aufstellen
         group.Title = "PlotPlanar"
-        ergjh = group.SetAdd(FT_Element, meshel.ID)
-        ergjh = group.Put(Gruppennr)
+        rueckgabe = group.SetAdd(FT_Element, meshel.ID)
+        rueckgabe = group.Put(Gruppennr)
 
 
         Dim deformed, igroup As Integer
@@ -220,11 +219,11 @@ Public Class Form1
 
         'und zeichnen lassen, aber nur die Gruppe mit den Platten drin.
         view.Draw(9) = True
-        ergjh = view.Put(ret)
+        rueckgabe = view.Put(ret)
 
 
         'die errechneten Elemente aufzeichnen
-        ergjh = view.Redraw
+        rueckgabe = view.Redraw
 
         'Elemente von der Benutzeroberfläche auswählen lassen
         Dim presult, anzsel As Integer
@@ -245,8 +244,8 @@ Public Class Form1
         view.Deformed = deformed
         view.Group = igroup
         view.Draw(9) = drawn
-        ergjh = view.Put(ret)
-        ergjh = view.Redraw
+        rueckgabe = view.Put(ret)
+        rueckgabe = view.Redraw
 
         'Ist ausgewähltes set leer?
         'dann PlotPlanar-Elemente wieder löschen wenn nichts ausgewählt wurde
@@ -254,18 +253,18 @@ Public Class Form1
 
         If presult <> -1 Or anzsel < 1 Then
             'löscht die erzeugten Plot-Planar-Elemente
-            ergjh = meshelem.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
-            ergjh = femap.feDelete(FT_Element, meshelem.ID)
+            rueckgabe = meshelem.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
+            rueckgabe = femap.feDelete(FT_Element, meshelem.ID)
 
-            ergjh = meshelem.Clear
+            rueckgabe = meshelem.Clear
             'Groups
-            ergjh = meshelem.Add(group.ID)
+            rueckgabe = meshelem.Add(group.ID)
             'und die Gruppe löschen
-            ergjh = femap.feDelete(FT_Group, meshelem.ID)
+            rueckgabe = femap.feDelete(FT_Group, meshelem.ID)
             'die Plot-Planar Eigenschaft löschen
-            ergjh = femap.feDelete(FT_PROPERTY, propID)
+            rueckgabe = femap.feDelete(FT_PROPERTY, propID)
             'den Eigenschaftssatz ebenso löschen
-            ergjh = femap.feDelete(FT_PROPERTY, propspID)
+            rueckgabe = femap.feDelete(FT_PROPERTY, propspID)
 
             femap.feAppUnLock()
             Exit Sub
@@ -281,34 +280,34 @@ Public Class Form1
         ' The picked plot-only plates become linear plates with the user's property. This must run
         ' before the cleanup below, because a converted element no longer matches the type rule
         ' and so survives the deletion.
-        ergjh = femap.feModifyElemType(outsetsel.ID, propspID, offsetonaxis, coordsys, edge1)
+        rueckgabe = femap.feModifyElemType(outsetsel.ID, propspID, offsetonaxis, coordsys, edge1)
 
         Dim group1 As Object
         group1 = femap.feGroup
         group1.Title = gtitle
-        ergjh = group1.SetAdd(FT_Element, outsetsel.ID)
-        ergjh = group1.Put(Gruppennr2)
+        rueckgabe = group1.SetAdd(FT_Element, outsetsel.ID)
+        rueckgabe = group1.Put(Gruppennr2)
 
         ' The model is rebuilt after the element types change, before the helper data is removed.
         femap.feFileRebuild(True, True)
 
         'Aufräumen: Plot-Planar-Elemente, Hilfsgruppe und Plot-Planar Eigenschaft wieder löschen
-        ergjh = meshelem.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
-        ergjh = femap.feDelete(FT_Element, meshelem.ID)
+        rueckgabe = meshelem.AddRule(C_PlotOnlyPlate, FGDEF_Elem_byType)
+        rueckgabe = femap.feDelete(FT_Element, meshelem.ID)
 
         'Hilfsgruppe löschen
-        ergjh = meshelem.Clear
-        ergjh = meshelem.Add(group.ID)
-        ergjh = femap.feDelete(FT_Group, meshelem.ID)
+        rueckgabe = meshelem.Clear
+        rueckgabe = meshelem.Add(group.ID)
+        rueckgabe = femap.feDelete(FT_Group, meshelem.ID)
 
         'Plot-Planar Eigenschaft löschen
-        ergjh = meshelem.Clear
-        ergjh = meshelem.Add(propID)
-        ergjh = femap.feDelete(FT_PROPERTY, meshelem.ID)
+        rueckgabe = meshelem.Clear
+        rueckgabe = meshelem.Add(propID)
+        rueckgabe = femap.feDelete(FT_PROPERTY, meshelem.ID)
 
         femap.feAppUnLock()
 
-        ergjh = view.Redraw
+        rueckgabe = view.Redraw
 
         Dim param As String
 
