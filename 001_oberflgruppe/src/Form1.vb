@@ -13,7 +13,7 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
     Dim IDHold As Integer
     Dim propout As Object
     Dim valuesout(3) As Double
-    Dim Gradient As Integer
+    Dim GruppenID As Integer
 
     ' Locks the application during the edit; every exit from here on must call feAppUnLock, or it
     ' stays locked. A failure inside unlocks it too before the error goes on.
@@ -65,19 +65,19 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
 
     ' Val reads leading digits only: "12abc" gives 12, text with no leading digits gives 0, and
     ' "3.5" rounds to 4.
-    Gradient = Val(E_ID.Text)
+    GruppenID = Val(E_ID.Text)
 
-    Dim Matgroup As Object
+    Dim Knotengruppe As Object
 
-    Matgroup = femap.feGroup
-    Matgroup.Title = E_TITLE.Text
+    Knotengruppe = femap.feGroup
+    Knotengruppe.Title = E_TITLE.Text
 
     Dim tempset As Object
     tempset = femap.feSet
     ret = tempset.AddSETRule(set3.ID, 20)
 
-    ret = Matgroup.SetAdd(7, tempset.ID)
-    ret = Matgroup.Put(Gradient)
+    ret = Knotengruppe.SetAdd(7, tempset.ID)
+    ret = Knotengruppe.Put(GruppenID)
 
     set1 = femap.feSet
     ' The elements using the temporary property are deleted before the property they reference.
@@ -98,7 +98,7 @@ Dim mg As New System.Resources.ResourceManager("Oberflgruppe.strings", GetType(F
 
     Dim Antwort As Integer = 0
     Dim txta As String = mg.GetString("txtgruppe") & _
-    Gradient & " >" & E_TITLE.Text & "< " & mg.GetString("txterfolg")
+    GruppenID & " >" & E_TITLE.Text & "< " & mg.GetString("txterfolg")
 
     femap.feAppMessage(Antwort, txta)
 
