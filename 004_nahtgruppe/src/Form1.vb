@@ -11,55 +11,54 @@ Public Class Form1
 	End Sub
 	
 	''' <summary>
-	''' Builds one group per pair of picked-surface curves that share entities, numbered upward from
-	''' the E_ID value, then a summary group, and reports the count.
+	''' Builds one element group per pair of plate properties of the picked elements that meet at a
+	''' seam (share nodes), numbered upward from the E_ID value, then a summary group, and reports
+	''' the count.
 	''' </summary>
 	Private Sub B_start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_start.Click
 		
-		Dim nodeset As Object
-		Dim nodeids() As Integer
+		Dim elemids() As Integer
 		
 		Dim no As Integer
 		Dim count As Integer
 		Dim ok As Integer
-		Dim setnod As Object
-		Dim setel As Object
-		Dim setout As Object
+		Dim elemsln As Object
+		Dim elemslf As Object
+		Dim nodesln As Object
 		
-		nodeset = femap.feNode
-		setnod = femap.feSet
-		setel = femap.feSet
-		setout = femap.feSet
+		elemsln = femap.feSet
+		elemslf = femap.feSet
+		nodesln = femap.feSet
 		
-		Dim setout2 As Object
+		Dim nodeslf As Object
 		Dim lrules As Object
-		Dim linesets As Object
+		Dim seamnodes As Object
 		
-		setout2 = femap.feSet
+		nodeslf = femap.feSet
 		lrules = femap.feSet
-		linesets = femap.feSet
+		seamnodes = femap.feSet
 		
-		Dim eset As Object
-		Dim erules As Object
+		Dim seamelems As Object
+		Dim seampair As Object
 		Dim elems As Object
-		Dim enodes As Object
+		Dim pairelems As Object
 		Dim groupset As Object
 		Dim groupids As Object
 		
-		eset = femap.feSet
-		erules = femap.feSet
+		seamelems = femap.feSet
+		seampair = femap.feSet
 		elems = femap.feSet
-		enodes = femap.feSet
+		pairelems = femap.feSet
 		groupset = femap.feSet
 		groupids = femap.feSet
 		
-		Dim el As Object
+		Dim group As Object
 		Dim elem As Object
-		Dim plinesID As Object
+		Dim partnerprops As Object
 		
 		elem = femap.feElem
-		plinesID = femap.feSet
-		el = femap.feGroup
+		partnerprops = femap.feSet
+		group = femap.feGroup
 		
 		E_ID.Enabled = False
 		E_TITLE.Enabled = False
@@ -70,151 +69,151 @@ Public Class Form1
 		' Every path below reaches feAppUnLock; keep any early exit from skipping it.
 		femap.feAppLock()
 		
-		Dim eid As Integer
+		Dim rc As Integer
 		Dim eset_alt As Object
 		
-		eid = -1
+		rc = -1
 		eset_alt = femap.feSet
 		
 		Dim id As Integer
-		Dim value As String
+		Dim prompt As String
 		Dim msg As String
 		Dim seltype As Integer
 		Dim sel_count As Integer
-		value = rm.GetString("txtEwaehlen")
+		prompt = rm.GetString("txtEwaehlen")
 		seltype = 8
-		eid = eset_alt.Select(seltype, True, value)
+		rc = eset_alt.Select(seltype, True, prompt)
 		
 		
 		sel_count = eset_alt.Count
 		
 		' ReDim gives indices 0 to sel_count, so the fill loop's count entries always fit; 3 picks
 		' give slots 0 to 3.
-		ReDim nodeids(sel_count)
+		ReDim elemids(sel_count)
 		
 		count = 0
 		id = eset_alt.first
 		Do While id <> 0
-			nodeids(count) = id
+			elemids(count) = id
 			count = count + 1
 			id = eset_alt.Next
 		Loop
 		
-		Dim rules As Object
-		rules = femap.feSet
-		ok = rules.AddRule(17, 33)
-		ok = rules.AddRule(18, 33)
+		Dim plateprops As Object
+		plateprops = femap.feSet
+		ok = plateprops.AddRule(17, 33)
+		ok = plateprops.AddRule(18, 33)
 		
-		Dim lfaceset As Object
-		lfaceset = femap.feSet
+		Dim selelems As Object
+		selelems = femap.feSet
 		
 		Dim n As Integer
 		For n = 0 To sel_count - 1
-			no = nodeids(n)
-			ok = lfaceset.AddRule(no, 21)
+			no = elemids(n)
+			ok = selelems.AddRule(no, 21)
 		Next n
 		
-		Dim faces As Object
-		faces = femap.feSet
-		ok = faces.AddSetRule(lfaceset.ID, 31)
-		Dim lines As Object
-		lines = femap.feSet
-		ok = lines.AddCommon(rules.ID, faces.ID)
+		Dim selprops As Object
+		selprops = femap.feSet
+		ok = selprops.AddSetRule(selelems.ID, 31)
+		Dim props As Object
+		props = femap.feSet
+		ok = props.AddCommon(plateprops.ID, selprops.ID)
 		
-		ok = lines.Count
+		ok = props.Count
 		count = 0
-		If lines.Count > 0 Then
+		If props.Count > 0 Then
 			Dim ln As Long
-			ln = lines.First
-			ok = plinesID.AddSet(lines.ID)
-			Dim LineNummer As Integer
+			ln = props.First
+			ok = partnerprops.AddSet(props.ID)
+			Dim GruppenNr As Integer
 			
 			' Val yields 0 for empty or non-numeric text.
-			LineNummer = Val(E_ID.Text)
+			GruppenNr = Val(E_ID.Text)
 			Do While ln > 0
-				ok = plinesID.Remove(ln)
-				ok = plinesID.Reset
+				ok = partnerprops.Remove(ln)
+				ok = partnerprops.Reset
 				
 				Dim lf As Long
-				lf = plinesID.First
+				lf = partnerprops.First
 				Do While lf > 0
 					
 					' The Add calls below add onto what the sets already hold, so each pair starts
 					' from empty.
-					ok = setout.Clear
-					ok = setout2.Clear
-					ok = linesets.Clear
-					ok = setnod.Clear
-					ok = setel.Clear
+					ok = nodesln.Clear
+					ok = nodeslf.Clear
+					ok = seamnodes.Clear
+					ok = elemsln.Clear
+					ok = elemslf.Clear
 					ok = lrules.Clear
-					ok = eset.Clear
-					ok = erules.Clear
+					ok = seamelems.Clear
+					ok = seampair.Clear
 					ok = elems.Clear
-					ok = enodes.Clear
+					ok = pairelems.Clear
 					
-					ok = setnod.AddRule(ln, 23)
-					ok = setel.AddRule(lf, 23)
+					ok = elemsln.AddRule(ln, 23)
+					ok = elemslf.AddRule(lf, 23)
 					
-					ok = setout.AddSetRule(setnod.ID, 20)
-					ok = setout2.AddSetRule(setel.ID, 20)
+					ok = nodesln.AddSetRule(elemsln.ID, 20)
+					ok = nodeslf.AddSetRule(elemslf.ID, 20)
 					
-					ok = linesets.AddCommon(setout.ID, setout2.ID)
+					ok = seamnodes.AddCommon(nodesln.ID, nodeslf.ID)
 					
-					If linesets.Count > 0 Then
-						ok = eset.AddSetRule(linesets.ID, 25)
+					If seamnodes.Count > 0 Then
+						ok = seamelems.AddSetRule(seamnodes.ID, 25)
 						
-						ok = enodes.AddSet(setnod.ID)
-						ok = enodes.AddSet(setel.ID)
+						ok = pairelems.AddSet(elemsln.ID)
+						ok = pairelems.AddSet(elemslf.ID)
 						
-						ok = erules.AddCommon(eset.ID, enodes.ID)
-						ok = elems.AddCommon(erules.ID, lfaceset.ID)
+						ok = seampair.AddCommon(seamelems.ID, pairelems.ID)
+						ok = elems.AddCommon(seampair.ID, selelems.ID)
 						
 						ok = groupset.Clear
 						ok = groupset.AddSet(elems.ID)
 						
 						If groupset.Count > 0 Then
-							' el is one group object reused for every Put; without clearing, each
+							' The one group object is reused for every Put; without clearing, each
 							' group would carry the previous one's contents.
-							ok = el.RangeDeleteAll(21)
-							ok = el.RangeDeleteAll(17)
+							ok = group.RangeDeleteAll(21)
+							ok = group.RangeDeleteAll(17)
 							' Str puts a space before non-negative numbers: title "Seam", ln 5, lf
 							' 12 give "Seam 5 - 12".
-							el.title = E_TITLE.Text & Str(ln) & " -" & Str(lf)
-							el.SetAdd(8, elems.ID)
-							ok = groupids.Add(LineNummer)
+							group.title = E_TITLE.Text & Str(ln) & " -" & Str(lf)
+							group.SetAdd(8, elems.ID)
+							ok = groupids.Add(GruppenNr)
 							
-							ok = el.NextEmptyID
-							ok = el.Put(LineNummer)
-							LineNummer = LineNummer + 1
+							ok = group.NextEmptyID
+							ok = group.Put(GruppenNr)
+							GruppenNr = GruppenNr + 1
 						End If
 						
 					End If
 					
-					lf = plinesID.Next
+					lf = partnerprops.Next
 					
 				Loop
 				
-				ln = lines.Next
+				ln = props.Next
 			Loop
 			If groupids.Count > 0 Then
 				
-				ok = el.RangeDeleteAll(21)
-				ok = el.RangeDeleteAll(17)
+				ok = group.RangeDeleteAll(21)
+				ok = group.RangeDeleteAll(17)
 				
-				el.title = E_TITLE.Text & "_summary"
+				group.title = E_TITLE.Text & "_summary"
 				
-				Dim lfaces As Long
+				Dim gid As Long
 				
-				For lfaces = Val(E_ID.Text) To Val(E_ID.Text) + groupids.Count - 1
-					ok = setnod.Clear
-					ok = setout.Clear
+				For gid = Val(E_ID.Text) To Val(E_ID.Text) + groupids.Count - 1
+					ok = elemsln.Clear
+					ok = nodesln.Clear
 					
-					ok = setnod.AddGroup(8, lfaces)
+					ok = elemsln.AddGroup(8, gid)
 					
-					ok = el.SetAdd(8, setnod.ID)
+					ok = group.SetAdd(8, elemsln.ID)
 					
-				Next lfaces
-				ok = el.Put(LineNummer)
+				Next gid
+				ok = group.Put(GruppenNr)
 				
 				' The count includes the summary group; it stays 0 when nothing is made, which
 				' raises the message severity.
