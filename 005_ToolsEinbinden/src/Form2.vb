@@ -64,7 +64,7 @@ Public Class Form2
     ''' <summary>
     ''' End stops the whole application, not just this form.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdfertigOK.Click
+    Private Sub cmdfertigOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdfertigOK.Click
         End
     End Sub
 End Class

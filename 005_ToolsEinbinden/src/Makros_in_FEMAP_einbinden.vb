@@ -19,11 +19,10 @@ Public Class Makros_in_FEMAP_einbinden
         'Sichern des Zustands von Femap ist hier nicht notwendig, weil kein Eingriff in Femap gemacht wird
 
         'FEMAP soll nicht die Masseinheiten ändern, weil sonst der Zustand nicht gesichert werden kann
-        Dim Applock As Integer = femap.feAppLock
+        femap.feAppLock()
         Try
 
-        'Bibbliotheken kopieren über FileSystemObject
-        Dim oFSO As New System.IO.DirectoryInfo(".")
+        'Bibliotheken kopieren
 
         'Neue Verzeichnisse erzeugen
         System.IO.Directory.CreateDirectory(pfad)
@@ -56,16 +55,15 @@ Public Class Makros_in_FEMAP_einbinden
         ' Locate the menu named "winLIFE"
         Dim indexOfWinlife% = -1
         ' Femap fills these arrays through the ByRef arguments.
-        Dim cntMnu% = 0 : Dim nmnuid() As Integer = Nothing : Dim vis() As Boolean = Nothing : Dim separator() As Boolean = Nothing : Dim twinlifee() As String = Nothing
+        Dim cntMnu% = 0 : Dim nmnuid() As Integer = Nothing : Dim vis() As Boolean = Nothing : Dim separator() As Boolean = Nothing : Dim titles() As String = Nothing
         Dim sichtbar As Boolean
 
-        Dim rc% = femap.feGetToolbarCommands("Menu Bar", cntMnu, nmnuid, vis, separator, twinlifee)
-        Dim nLen As Integer = cntMnu            ' Define the range for the number of submenu items
+        Dim rc% = femap.feGetToolbarCommands("Menu Bar", cntMnu, nmnuid, vis, separator, titles)
         ' The first top-level entry titled exactly "winLIFE" is reused, so only one submenu is
         ' created.
-        For I% = 0 To nLen - 1
+        For I% = 0 To cntMnu - 1
             ' Look for the winLIFE Submenu
-            If twinlifee(I) = "winLIFE" Then
+            If titles(I) = "winLIFE" Then
                 indexOfWinlife = nmnuid(I)      ' Get the ID of the found submenu
                 sichtbar = vis(I)
                 Exit For                        ' Get out of the loop
@@ -83,52 +81,52 @@ Public Class Makros_in_FEMAP_einbinden
         End If
 
         ' The arrays are cleared so the sub-command query fills fresh ones. A new, empty submenu
-        ' may leave twinlifee as Nothing, hence the checks below.
-        nmnuid = Nothing : vis = Nothing : twinlifee = Nothing 'Variablen neu initialisieren
+        ' may leave titles as Nothing, hence the checks below.
+        nmnuid = Nothing : vis = Nothing : titles = Nothing 'Variablen neu initialisieren
 
         ' Get All sub commands
-        rc = femap.feGetToolbarSubCommands(indexOfWinlife, cntMnu, nmnuid, vis, twinlifee)
+        rc = femap.feGetToolbarSubCommands(indexOfWinlife, cntMnu, nmnuid, vis, titles)
         ' The user command is registered on every run. Only its menu entry is guarded, and the
         ' guard needs the same exact title.
-        Dim spuserid% = femap.feAddUserCommand("Oberflächengruppe erzeugen", pfad & "oberflgruppe.exe", "", "")
+        femap.feAddUserCommand("Oberflächengruppe erzeugen", pfad & "oberflgruppe.exe", "", "")
         Dim spEvent As Integer
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Oberflächengruppe erzeugen") = -1 Then
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Oberflächengruppe erzeugen") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Oberflächengruppe erzeugen", "", spEvent)
         End If
 
-        Dim plateuserid% = femap.feAddUserCommand("Oberflächenelemente erzeugen", pfad + "oberflplates.exe", "", "")
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Oberflächenelemente erzeugen") = -1 Then
+        femap.feAddUserCommand("Oberflächenelemente erzeugen", pfad + "oberflplates.exe", "", "")
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Oberflächenelemente erzeugen") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Oberflächenelemente erzeugen", "", spEvent)
         End If
 
-        Dim nahtuserid% = femap.feAddUserCommand("Schweissnahtgruppen erzeugen", pfad & "nahtgruppe.exe", "", "")
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Schweissnahtgruppen erzeugen") = -1 Then
+        femap.feAddUserCommand("Schweissnahtgruppen erzeugen", pfad & "nahtgruppe.exe", "", "")
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Schweissnahtgruppen erzeugen") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Schweissnahtgruppen erzeugen", "", spEvent)
         End If
 
-        Dim exportuserid% = femap.feAddUserCommand("Spannungen für winLIFE exportieren", pfad & "winLIFEexport.exe", "", "")
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Spannungen für winLIFE exportieren") = -1 Then
+        femap.feAddUserCommand("Spannungen für winLIFE exportieren", pfad & "winLIFEexport.exe", "", "")
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Spannungen für winLIFE exportieren") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Spannungen für winLIFE exportieren", "", spEvent)
         End If
 
-        Dim importuserid% = femap.feAddUserCommand("Schäden importieren", pfad + "importneutral.exe", "", "")
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Schäden importieren") = -1 Then
+        femap.feAddUserCommand("Schäden importieren", pfad + "importneutral.exe", "", "")
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Schäden importieren") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Schäden importieren", "", spEvent)
         End If
 
-        Dim meshuserid% = femap.feAddUserCommand("Knotenliste ausgeben", pfad & "knotengruppe.exe", "", "")
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Knotenliste ausgeben") = -1 Then
+        femap.feAddUserCommand("Knotenliste ausgeben", pfad & "knotengruppe.exe", "", "")
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Knotenliste ausgeben") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Knotenliste ausgeben", "", spEvent)
         End If
 
-        Dim elementuserid% = femap.feAddUserCommand("Elementliste ausgeben", pfad + "elementgruppe.exe", "", "")
-        If twinlifee Is Nothing OrElse Array.IndexOf(twinlifee, "Elementliste ausgeben") = -1 Then
+        femap.feAddUserCommand("Elementliste ausgeben", pfad + "elementgruppe.exe", "", "")
+        If titles Is Nothing OrElse Array.IndexOf(titles, "Elementliste ausgeben") = -1 Then
             rc = femap.feAddToolbarSubmenuUserCommand(indexOfWinlife, -1, "Elementliste ausgeben", "", spEvent)
         End If
 
         Finally
         'Nach letztem Zugriff wieder entsperren
-        Applock = femap.feAppUnLock()
+        femap.feAppUnLock()
         End Try
     End Sub
 
