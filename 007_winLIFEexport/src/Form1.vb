@@ -68,21 +68,21 @@ Public Class Form1
         End If
         femap.feAppLock()
         SaveFileDialog1.ShowDialog()
-        Dim text As String
-        text = SaveFileDialog1.FileName
+        Dim nodeFile As String
+        nodeFile = SaveFileDialog1.FileName
         ' The upper bound is nodeCount, so one spare element exists that is never written out.
-        Dim array(nodeCount) As Integer
+        Dim nodearray(nodeCount) As Integer
         zaehler = 0
         nodeId = setWork.first
         ' Nothing is 0 for Integer, so the walk ends when Next returns 0.
         While nodeId <> Nothing
-            array(zaehler) = nodeId
+            nodearray(zaehler) = nodeId
             zaehler = zaehler + 1
             nodeId = setWork.Next
         End While
         ' Opening for Output empties the file first, so the append below never adds to old
         ' contents, even when nothing is written.
-        FileOpen(1, text, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
+        FileOpen(1, nodeFile, OpenMode.Output, OpenAccess.Write, OpenShare.Shared)
         FileClose(1)
         If Err.Number <> 0 Then
             femap.feAppUnlock()
@@ -93,15 +93,15 @@ Public Class Form1
         ' Only a Select result of -1 writes nodes; otherwise knotenanzahl stays 0 and a warning
         ' follows.
         If rc = -1 Then
-            Schreibe_Knotenliste(knotenanzahl, array, text)
+            Schreibe_Knotenliste(knotenanzahl, nodearray, nodeFile)
         End If
         Dim rctype As Integer
         rctype = 0
         If knotenanzahl < 1 Then
             rctype = 3
         End If
-        Dim text2 As String = rm.GetString("txtexport") & text & rm.GetString("txtwith") & knotenanzahl & rm.GetString("txtKerzeuget")
-        femap.feAppMessage(rctype, text2)
+        Dim abschlusstext As String = rm.GetString("txtexport") & nodeFile & rm.GetString("txtwith") & knotenanzahl & rm.GetString("txtKerzeuget")
+        femap.feAppMessage(rctype, abschlusstext)
         femap.feViewRedraw(0)
         femap.feAppUnlock()
         Application.Exit()
