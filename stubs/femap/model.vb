@@ -1,6 +1,6 @@
 ' Ersatz für FEMAP (Stand-in, kein Nachbau des FEA-Programms): hält ein Modell im Speicher, liest es
 ' aus der Textdatei, die FEMAP_MODEL nennt, und schreibt es bei jedem feAppUnLock dorthin zurück.
-' Es kennt nur die Aufrufe, die die winLIFE-Programme machen (siehe femap-standin.md).
+' Es kennt nur die Aufrufe, die die winLIFE-Programme machen (siehe README.md).
 
 ''' <summary>Das laufende FEMAP mit seinem offenen Modell.</summary>
 <ComVisible(True), ProgId("femap.model")>
