@@ -547,22 +547,22 @@ Partial Public Class Form1
         '*** --------------------------------------------------***
         outset = femap.feOutputSet
 
-        Dim NumOutsets, OutsetID, Format As Integer
+        Dim rc, OutsetID, NumOutsets As Integer
 
-        Dim Title, ContourTitle As Object
+        Dim OutsetIDs, OutsetTitles As Object
 
         Dim MinID As Integer = 0
         Dim MaxID As Integer = 0
 
-        NumOutsets = outset.GetTitleList(MinID, MaxID, Format, Title, ContourTitle) ' Einlesen aller Outputsets in DB
+        rc = outset.GetTitleList(MinID, MaxID, NumOutsets, OutsetIDs, OutsetTitles) ' Einlesen aller Outputsets in DB
         ' The list is cleared before the checks, so a failed check or a cancelled file dialog
         ' leaves no sets from an earlier run.
         LB_OUTPUTSET.Items.Clear()
 
-        ' The loop below uses Format as the number of entries in Title and ContourTitle, so a
-        ' value below 1 means there are no output sets to list. The dialog stops here, before any
+        ' The loop below uses NumOutsets as the number of entries in OutsetIDs and OutsetTitles, so
+        ' a value below 1 means there are no output sets to list. The dialog stops here, before any
         ' file is requested.
-        If Format < 1 Then
+        If NumOutsets < 1 Then
             MsgBox(rm.GetString("txtkeinOutput"), MsgBoxStyle.Exclamation, rm.GetString("txtfehler"))
             Exit Sub
         End If
@@ -587,10 +587,10 @@ Partial Public Class Form1
         ' On cancel, the option groups stay visible and the list stays empty, so the user can
         ' adjust the options and start again.
         If Me.SaveFileDialog1.ShowDialog = DialogResult.OK Then
-            For OutsetID = 1 To Format
-                ' Title and ContourTitle are zero-based, so set numbers 1 to Format map to indices
-                ' 0 to Format-1.
-                LB_OUTPUTSET.Items.Add(Title(OutsetID - 1) & "     " & ContourTitle(OutsetID - 1))
+            For OutsetID = 1 To NumOutsets
+                ' OutsetIDs and OutsetTitles are zero-based, so set numbers 1 to NumOutsets map to
+                ' indices 0 to NumOutsets-1.
+                LB_OUTPUTSET.Items.Add(OutsetIDs(OutsetID - 1) & "     " & OutsetTitles(OutsetID - 1))
             Next OutsetID
             GB_OUTPUTSET.Visible = True
             LB_OUTPUTSET.Visible = True
