@@ -58,8 +58,8 @@ Partial Public Class Form1
 			bestimme_array_topology(elem.topology, elem_top_aktuell, top_array)
 			Dim cnt As Integer
 			cnt = 0
-			' Only plot-only elements feed iring. Only plate types C_Plate_L and C_Plate_P feed iring2
-			' and the property list.
+			' Only plot-only elements feed iring. Only plate types C_Plate_L and C_Plate_P feed
+			' iring2 and the property list.
 			If elem.type = C_PlotOnly Then
 				
 				flag_wert0 = True ' Flag setzen = nur für Elementgruppen-Ringsuche von Wert 0 benötigt
