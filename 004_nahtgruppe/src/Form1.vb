@@ -31,11 +31,9 @@ Public Class Form1
 		nodesln = femap.feSet
 		
 		Dim nodeslf As Object
-		Dim lrules As Object
 		Dim seamnodes As Object
 		
 		nodeslf = femap.feSet
-		lrules = femap.feSet
 		seamnodes = femap.feSet
 		
 		Dim seamelems As Object
@@ -53,10 +51,8 @@ Public Class Form1
 		groupids = femap.feSet
 		
 		Dim group As Object
-		Dim elem As Object
 		Dim partnerprops As Object
 		
-		elem = femap.feElem
 		partnerprops = femap.feSet
 		group = femap.feGroup
 		
@@ -145,7 +141,6 @@ Public Class Form1
 					ok = seamnodes.Clear
 					ok = elemsln.Clear
 					ok = elemslf.Clear
-					ok = lrules.Clear
 					ok = seamelems.Clear
 					ok = seampair.Clear
 					ok = elems.Clear
